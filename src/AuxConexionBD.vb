@@ -130,7 +130,7 @@ Public Class AuxConexionBD
 
     End Function
 
-    Public Sub Insert_BD_Local(ByVal Tabla As String, ByVal Campos_Valores As String, ByVal tienda As String, ByVal Migracion As Boolean, Optional ByVal condicion As String = "")
+    Public Sub Insert_BD_Local(ByVal Tabla As String, ByVal Campos_Valores As String, Optional ByVal tienda As String = "", Optional ByVal Migracion As Boolean = False, Optional ByVal condicion As String = "")
 
         Dim x As Integer
 
@@ -178,7 +178,7 @@ Public Class AuxConexionBD
 
     End Sub
 
-    Public Sub Update_BD_Local(ByVal Tabla As String, ByVal Campos_Valores As String, ByVal tienda As String, ByVal Migracion As Boolean, Optional ByVal condicion As String = "",
+    Public Sub Update_BD_Local(ByVal Tabla As String, ByVal Campos_Valores As String, Optional ByVal tienda As String = "", Optional ByVal Migracion As Boolean = False, Optional ByVal condicion As String = "",
                                Optional ByVal GeneraIncidencia As Boolean = False, Optional ByVal CodIncidencia As String = "", Optional ByVal DetalleModificacion As String = "",
                                Optional ByVal textolibreincidencia As String = "", Optional ByVal codEmpleado_autor As Long = -1)
         Dim x As Integer
@@ -232,7 +232,7 @@ Public Class AuxConexionBD
 
     End Sub
 
-    Public Sub Delete_BD_Local(ByVal Tabla As String, ByVal tienda As String, ByVal Migracion As Boolean, Optional ByVal condicion As String = "")
+    Public Sub Delete_BD_Local(ByVal Tabla As String, Optional ByVal tienda As String = "", Optional ByVal Migracion As Boolean = False, Optional ByVal condicion As String = "")
 
         Dim Consulta_SQL As String
 

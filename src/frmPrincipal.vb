@@ -278,7 +278,7 @@ Public Class frmPrincipal
         End If
     End Sub
     Private Sub CaducarAnterior(conexion As OleDb.OleDbConnection)
-        Dim bd As New ConexionBD(conexion)
+        Dim bd As New AuxConexionBD(conexion)
         Dim cadena As String = "temp_4=5|"
         bd.Update_BD_Local("temp_1", cadena)
         cadena = "entradas_4=5|"
@@ -297,7 +297,7 @@ Public Class frmPrincipal
             Dim sql As String
             sql = "Select count(*) as cantidad from " & nomtabla
             'Cuento los registros en la base de datos anterior
-            Dim bd As New ConexionBD(conexion)
+            Dim bd As New AuxConexionBD(conexion)
             dataR = bd.ConsultaBD(sql)
             If dataR.Read = True Then
                 registrosAntes = dataR.Item("cantidad")
@@ -715,7 +715,7 @@ Public Class frmPrincipal
         cadena = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Application.StartupPath & "\Informes.accdb"
         Dim conexion As New OleDb.OleDbConnection(cadena)
         conexion.Open()
-        Dim bd_2 As New Utilidades.ConexionBD(conexion)
+        Dim bd_2 As New AuxConexionBD(conexion)
         Dim dataR As OleDb.OleDbDataReader = bd_2.ConsultaBD("select * from listadostemporal")
         If dataR.Read = True Then
             disco = dataR.Item("list2")
