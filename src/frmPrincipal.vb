@@ -231,6 +231,8 @@ Public Class frmPrincipal
                                     ' the nomtabla field. So nomtabla must be set before the
                                     ' thread starts and must not change until IsAlive turns false.
                                     ' The field only moves on at i += 1, after this wait.
+                                    Dim espera As New frmEspera(nomtabla, posicion, tamaño, col, tam, idioma)
+                                    espera.Show()
                                     Dim hilo1 = New Thread(AddressOf pasarTabla)
                                     hilo1.Start()
                                     Me.Refresh()
@@ -243,6 +245,7 @@ Public Class frmPrincipal
                                         ' again during this wait.
                                         Application.DoEvents()
                                     End While
+                                    espera.Cerrar()
                                     'Aqui añado la tabla en el grid de datos
                                     AñadirTablaEnGrid(conexion)
                                 End If
