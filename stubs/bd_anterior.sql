@@ -14,3 +14,6 @@ insert into productos values (1, 'Camisa', 29.9, 'Unidades', ''), (2, 'Pantalon'
 insert into familias values (1, 'Camisas'), (2, 'Pantalones');
 insert into cierre_caja values ('30/11/2026', 812.4);
 insert into Colores values (3, 0, 0, 0, 0, 0);
+insert into articulos_baja values (7);
+insert into cabecera_factura values (1, 45.5);
+insert into detalle_factura values (1, 'Camisa');

@@ -12,3 +12,6 @@ create table productos (codigo INT, nombre TEXT, precio DOUBLE, unidadmedida TEX
 create table familias (codigo INT, nombre TEXT);
 create table cierre_caja (fecha TEXT, total DOUBLE);
 create table Colores (id_color INT, barras INT, foco INT, textbox INT, resalto INT, letra INT);
+create table articulos_baja (codigo INT);
+create table cabecera_factura (numero INT, total DOUBLE);
+create table detalle_factura (numero INT, producto TEXT);

@@ -1,11 +1,7 @@
 Imports Xunit
 
 Public Class MigracionTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Muestras.Borrar()
-    End Sub
+    Inherits ConMuestras
 
     <Fact>
     Sub AceptarCopiaLasTablasComunesYMarcaLaMigracion()

@@ -27,6 +27,22 @@ Module Muestras
         Return con
     End Function
 
+    Function Anterior(nombre As String) As OleDbConnection
+        Dim con As New OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Application.StartupPath & "\" & nombre & ".mdb")
+        con.Open()
+        Return con
+    End Function
+
+    ' Migrates through the screen and gives the tables that its grid lists.
+    Function Migrar(con As OleDbConnection) As List(Of String)
+        Dim frm As frmPrincipal = Principal(con)
+        frm.Show()
+        frm.cmdAceptar.PerformClick()
+        Dim tablas As List(Of String) = frm.gridRegistros.Rows.Cast(Of DataGridViewRow).Select(Function(fila) CStr(fila.Cells(0).Value)).ToList()
+        frm.Close()
+        Return tablas
+    End Function
+
     Sub Borrar()
         For Each nombre As String In hechos
             For Each fichero As String In {"Informes.accdb", nombre & ".ACCDB", nombre & ".mdb"}
@@ -46,3 +62,12 @@ Module Muestras
         Return dataR.Item(0)
     End Function
 End Module
+
+''' <summary>A test class whose sample databases go when each test ends.</summary>
+Public MustInherit Class ConMuestras
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Muestras.Borrar()
+    End Sub
+End Class

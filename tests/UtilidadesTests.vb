@@ -2,11 +2,7 @@ Imports Utilidades
 Imports Xunit
 
 Public Class UtilidadesTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Muestras.Borrar()
-    End Sub
+    Inherits ConMuestras
 
     <Fact>
     Sub LasEtiquetasTomanElColorDeLetraDelTerminal()
