@@ -1,3 +1,4 @@
+Imports System.Data.OleDb
 Imports System.IO
 Imports Xunit
 
@@ -55,7 +56,9 @@ Public Class ReglasTests
     <InlineData(30, False)>
     Sub LosValesSinUsarSoloDuranHasta2050ConCaducidadMenosUno(dias As Integer, hasta2050 As Boolean)
         Dim con = Muestras.Preparar("MODAS")
-        Call New AuxConexionBD(Muestras.Anterior("MODAS")).GrabacionBD("update relaciones_fijas set daton = " & dias & " where indice = 'DiasCaducidadValeDescuento'")
+        Dim caducidad As New OleDbCommand("update relaciones_fijas set daton = ? where indice = 'DiasCaducidadValeDescuento'", Muestras.Anterior("MODAS"))
+        caducidad.Parameters.AddWithValue("daton", dias)
+        caducidad.ExecuteNonQuery()
         Muestras.Migrar(con)
 
         Dim esperado As String = If(hasta2050, New Date(2050, 1, 1).ToShortDateString, "31/12/2026")
