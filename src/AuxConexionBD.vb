@@ -119,6 +119,7 @@ Public Class AuxConexionBD
 
         Catch Ex As Exception
             MsgBox("Si le aparece este mensaje durante la migración, por favor póngase en contacto con la empresa GarraVio")
+            numregistros = -1
         End Try
 
         If comando IsNot Nothing Then comando.Dispose()
@@ -141,7 +142,7 @@ Public Class AuxConexionBD
             If InStr(vector_campos_valores(x), "=") <> 0 Then
                 Continue For
             End If
-            vector_campos_valores(x - 1) = vector_campos_valores(x - 1) & vector_campos_valores(x)
+            vector_campos_valores(x - 1) = vector_campos_valores(x - 1) & "|" & vector_campos_valores(x)
             vector_campos_valores(x) = ""
         Next
 
@@ -168,9 +169,7 @@ Public Class AuxConexionBD
 
             Dim Consulta_SQL As String = "Insert into " & Tabla & " " & cad & " values " & Cadena_Valores
 
-            GrabacionBD(Consulta_SQL)
-
-            If Migracion Then
+            If GrabacionBD(Consulta_SQL) <> -1 And Migracion Then
                 GenerarLineaSql(Consulta_SQL, tienda)
             End If
 
@@ -190,7 +189,7 @@ Public Class AuxConexionBD
             If InStr(vector_campos_valores(x), "=") <> 0 Then
                 Continue For
             End If
-            vector_campos_valores(x - 1) = vector_campos_valores(x - 1) & vector_campos_valores(x)
+            vector_campos_valores(x - 1) = vector_campos_valores(x - 1) & "|" & vector_campos_valores(x)
             vector_campos_valores(x) = ""
         Next
 
@@ -224,9 +223,7 @@ Public Class AuxConexionBD
             GenerarIncidencia(Tabla, condicion, Cadena_Valores, DetalleModificacion, CodIncidencia, codEmpleado_autor, textolibreincidencia)
         End If
 
-        GrabacionBD(Consulta_sql)
-
-        If Migracion Then
+        If GrabacionBD(Consulta_sql) <> -1 And Migracion Then
             GenerarLineaSql(Consulta_sql, tienda)
         End If
 
@@ -242,9 +239,7 @@ Public Class AuxConexionBD
             Consulta_SQL = "Delete from " & Tabla & " where " & condicion
         End If
 
-        GrabacionBD(Consulta_SQL)
-
-        If Migracion Then
+        If GrabacionBD(Consulta_SQL) <> -1 And Migracion Then
             GenerarLineaSql(Consulta_SQL, tienda)
         End If
 
@@ -322,11 +317,11 @@ Public Class AuxConexionBD
             If campos(i) <> "" Then
                 Select Case ds.Tables("tabla").Columns(campos(i)).DataType.ToString
                     Case "System.Int32", "System.Int16", "System.Int64", "System.Integer"
-                        CadenaValores = CadenaValores & campos(i) & "=" & valores(i) & ", "
+                        CadenaValores = CadenaValores & campos(i) & "=" & IIf(Len(valores(i)) = 0, 0, valores(i)) & ", "
                     Case "System.Double"
-                        CadenaValores = CadenaValores & campos(i) & "=" & Replace(valores(i), ",", ".") & ", "
+                        CadenaValores = CadenaValores & campos(i) & "=" & IIf(Len(valores(i)) = 0, 0, Replace(valores(i), ",", ".")) & ", "
                     Case "System.Boolean"
-                        CadenaValores = CadenaValores & campos(i) & "=" & IIf(valores(i).Length = 0, 0, valores(i)) & ", "
+                        CadenaValores = CadenaValores & campos(i) & "=" & IIf(Len(valores(i)) = 0, 0, valores(i)) & ", "
                     Case "System.DateTime"
                         CadenaValores = CadenaValores & campos(i) & "='" & LiteralSql(valores(i)) & "', "
                     Case "System.Byte"
@@ -405,6 +400,7 @@ Public Class AuxConexionBD
 
         Dim valorActual As String
         Dim registro As OleDb.OleDbDataReader = ConsultaBD(Consulta_SQL)
+        If registro Is Nothing Then Return False
 
         If registro.Read Then
 
@@ -414,13 +410,16 @@ Public Class AuxConexionBD
             On Error Resume Next
             Err.Clear()
 
-            If Trim(UCase(Str(registro.Item(0)))) <> Trim(valorActual) Then
+            ' Str throws on a text value. Worked out on a line of its own, the error then skips this
+            ' comparison, and the text comparison below runs instead.
+            Dim anterior As String = Trim(UCase(Str(registro.Item(0))))
+            If Err.Number = 0 And anterior <> Trim(valorActual) Then
                 ValorAnterior1 = UCase(Str(registro.Item(0)))
                 ValorNuevo1 = valorActual
                 existeModificacion = True
             End If
 
-            If Not Err Is Nothing Then
+            If Err.Number <> 0 Then
                 If Trim(UCase(registro.Item(0))) <> Trim(valorActual) Then
                     ValorAnterior1 = UCase(registro.Item(0))
                     ValorNuevo1 = valorActual
@@ -482,6 +481,7 @@ Public Class AuxConexionBD
             End If
 
         End If
+        registro.Close()
         ValorAnterior1 = Replace(ValorAnterior1, "'", "''")
         ValorAnterior2 = Replace(ValorAnterior2, "'", "''")
         ValorAnterior3 = Replace(ValorAnterior3, "'", "''")

@@ -22,12 +22,31 @@ Public Class AuxConexionBDTests
         Dim con = Muestras.Preparar("MODAS")
         Dim bd As New AuxConexionBD(con)
         bd.Update_BD_Local("FormaPago", "posicion=2|", "", False, "codigo=2", True, "3", "posicion||")
+        bd.Update_BD_Local("FormaPago", "nombre=Tarjeta|", "", False, "codigo=2", True, "3", "nombre||")
         Assert.Equal(0L, Muestras.Valor(con, "select count(*) from Incidencias"))
 
         bd.Update_BD_Local("FormaPago", "posicion=5|", "", False, "codigo=2", True, "3", "posicion||")
         Assert.Equal(1L, Muestras.Valor(con, "select count(*) from Incidencias"))
         Assert.Equal("posicion", Muestras.Valor(con, "select Dato1 from Incidencias"))
         Assert.Equal("5", Muestras.Valor(con, "select Dato1_Nuevo from Incidencias"))
+    End Sub
+
+    <Fact>
+    Sub SiFallaLaConsultaDeLaIncidenciaSeAvisaYSeActualizaSinIncidencia()
+        Dim con = Muestras.Preparar("MODAS")
+        Dim bd As New AuxConexionBD(con)
+        Assert.Equal(1, Muestras.Mensajes(Sub() bd.Update_BD_Local("FormaPago", "posicion=7|", "", False, "codigo=2", True, "3", "no_existe||")))
+
+        Assert.Equal(7, Muestras.Valor(con, "select posicion from FormaPago where codigo = 2"))
+        Assert.Equal(0L, Muestras.Valor(con, "select count(*) from Incidencias"))
+    End Sub
+
+    <Fact>
+    Sub ActualizarUnNumeroSinValorLoDejaACero()
+        Dim con = Muestras.Preparar("MODAS")
+        Assert.Equal(0, Muestras.Mensajes(Sub() Call New AuxConexionBD(con).Update_BD_Local("FormaPago", "posicion=|", "", False, "codigo=2")))
+
+        Assert.Equal(0, Muestras.Valor(con, "select posicion from FormaPago where codigo = 2"))
     End Sub
 
     <Theory>
@@ -42,6 +61,20 @@ Public Class AuxConexionBDTests
 
             Assert.Equal({"Delete from FormaPago where codigo=2"}, File.ReadAllLines(ruta))
             Assert.Equal(1L, Muestras.Valor(con, "select count(*) from FormaPago"))
+        Finally
+            File.Delete(ruta)
+        End Try
+    End Sub
+
+    <Fact>
+    Sub UnaSentenciaQueFallaNoSeApuntaEnElFichero()
+        Dim con = Muestras.Preparar("MODAS")
+        Dim ruta As String = Path.Combine(Path.GetDirectoryName(GetType(AuxConexionBD).Assembly.Location), "t_tienda1.sql")
+        File.WriteAllText(ruta, "")
+        Try
+            Assert.Equal(1, Muestras.Mensajes(Sub() Call New AuxConexionBD(con).Delete_BD_Local("FormaPago", "Tienda1", True, "no_existe=2")))
+
+            Assert.Empty(File.ReadAllLines(ruta))
         Finally
             File.Delete(ruta)
         End Try

@@ -56,6 +56,21 @@ Module Muestras
         Return New frmPrincipal(con, Disco, Procesador, New Utilidades.Redimensionar(con, Disco, Procesador), idioma)
     End Function
 
+    ' Runs paso and presses OK on each message box that the program shows meanwhile; gives how many.
+    Function Mensajes(paso As Action) As Integer
+        Dim vistos As New HashSet(Of Form)
+        Using reloj As New Timer With {.Interval = 200}
+            AddHandler reloj.Tick, Sub()
+                                       For Each mensaje As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                           If vistos.Add(mensaje) Then mensaje.BeginInvoke(New MethodInvoker(AddressOf mensaje.Close))
+                                       Next
+                                   End Sub
+            reloj.Start()
+            paso()
+        End Using
+        Return vistos.Count
+    End Function
+
     Function Valor(con As OleDbConnection, sql As String) As Object
         Dim dataR As OleDbDataReader = New AuxConexionBD(con).ConsultaBD(sql)
         If Not dataR.Read() Then Return Nothing
