@@ -25,6 +25,7 @@ Public Class frmPrincipal
     Dim colorletralabel As Color
     Dim cancelar As Boolean = False
     Dim RutaBDAnterior As String = ""
+    Dim copiaFallida As Boolean = False
 
     Private Sub cmd_Salir_Click(sender As Object, e As EventArgs) Handles cmd_Salir.Click
         Me.Close()
@@ -57,15 +58,15 @@ Public Class frmPrincipal
     Private Function AbrirConexionBDAnterior() As System.Data.OleDb.OleDbConnection
         Dim conexion As OleDb.OleDbConnection
         Dim pass As String = "<OLD_DB_PASSWORD>"
-        ' If Open throws, the connection comes back closed. MigrarBD, pasarTabla and
-        ' ActualizoFormaPago check State before using it. The path comes from RutaBDAnterior, so
-        ' ExisteBDAnterior must have run first.
+        ' If Open throws, the message is shown and the connection comes back closed.
+        ' cmdAceptar_Click, MigrarBD, pasarTabla and ActualizoFormaPago check State before using it.
+        ' The path comes from RutaBDAnterior, so ExisteBDAnterior must have run first.
         Dim cadena As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & RutaBDAnterior & ";Jet OLEDB:Database Password=" + pass + ";User ID=Admin"
         conexion = New OleDb.OleDbConnection(cadena)
         Try
             conexion.Open()
         Catch ex As Exception
-
+            MsgBox("Si le aparece este mensaje durante la migración, por favor póngase en contacto con la empresa GarraVio")
         End Try
 
         Return conexion
@@ -97,6 +98,7 @@ Public Class frmPrincipal
     Private Sub cmdAceptar_Click(sender As Object, e As EventArgs) Handles cmdAceptar.Click
         'Migro la base de datos
         con_anterior = AbrirConexionBDAnterior()
+        If con_anterior.State <> ConnectionState.Open Then Return
         Me.Panel1.Visible = True
         Me.Label2.Visible = False
         Me.Label5.Visible = True
@@ -105,10 +107,11 @@ Public Class frmPrincipal
         Me.Label1.Visible = False
         Me.fr_botones.Visible = False
         ' The order matters. MigrarBD copies the tables and writes the Migracion.Net marker, then
-        ' ActualizoFormaPago adds payment methods with codes above 4 to the new database.
+        ' ActualizoFormaPago adds payment methods with codes above 4 to the new database. If a table
+        ' failed to copy, neither is done, so that the next start migrates once more.
         MigrarBD()
         'AQUI DESPUES DE MOVER LA BD TENGO QUE ACTUALIZAR LA FORMA_PAGO
-        ActualizoFormaPago()
+        If Not copiaFallida Then ActualizoFormaPago()
         ' identificador is disk plus processor joined, with single quotes doubled for the SQL
         ' literal.
         bd.Update_BD_Local("Opciones_terminal", "id_color=7|", "", False, "identificador='" & Replace(disco_num & procesador, "'", "''") & "'", False)
@@ -255,6 +258,7 @@ Public Class frmPrincipal
                 End If
                 i += 1
             End While
+            conexion.Close()
         End If
 
 
@@ -262,14 +266,16 @@ Public Class frmPrincipal
         Me.PanelBarraCarga.Visible = False
         Me.fr_botones.Visible = True
         Me.frInfoMigracion.Visible = False
-        ' Once these panels switch, the Migracion.Net row below is written whatever the copy
-        ' result. From then on HaMigradoInformacion makes Load close the form. In the
+        ' Once these panels switch, the Migracion.Net row below is written unless a table failed
+        ' to copy. From then on HaMigradoInformacion makes Load close the form. In the
         ' FechaMigracion format, "/" is replaced by the current culture's date separator.
         Me.frFinMigracion.Visible = True
-        'Indico el la relaciones_fijas que la migración a .NET se hizo
-        bd.GrabacionBD("insert into relaciones_fijas (indice,datoa) values ('Migracion.Net','SI')")
-        'Cojo la fecha de cuando se hizo
-        bd.GrabacionBD("insert into relaciones_fijas (indice,datoa) values ('FechaMigracion','" & Date.Now.ToString("dd/MM/yyyy") & "')")
+        If Not copiaFallida Then
+            'Indico el la relaciones_fijas que la migración a .NET se hizo
+            bd.GrabacionBD("insert into relaciones_fijas (indice,datoa) values ('Migracion.Net','SI')")
+            'Cojo la fecha de cuando se hizo
+            bd.GrabacionBD("insert into relaciones_fijas (indice,datoa) values ('FechaMigracion','" & Date.Now.ToString("dd/MM/yyyy") & "')")
+        End If
 
         'Pongo la opcion en la tabla de opciones --> submenu
         Dim cadena As String = "cifras=|"
@@ -305,6 +311,7 @@ Public Class frmPrincipal
             If dataR.Read = True Then
                 registrosAntes = dataR.Item("cantidad")
             End If
+            dataR.Close()
             'Cuento los registros en la base de datos nueva
             con.Close()
             con.Open()
@@ -313,6 +320,7 @@ Public Class frmPrincipal
             If dataR.Read = True Then
                 registrosDespues = dataR.Item("cantidad")
             End If
+            dataR.Close()
             ' Tables that are empty in the old database get no grid row.
             If registrosAntes > 0 Then
                 Me.gridRegistros.Rows.Add(New Object() {ObtenerDescTabla(), registrosAntes, registrosDespues, "OK"})
@@ -348,10 +356,12 @@ Public Class frmPrincipal
             If nomtabla = "FormaPago" Then
                 ' FormaPago rows are inserted later by ActualizoFormaPago, which only takes codes
                 ' above 4. Impresoras is never copied.
+                conexion.Close()
                 Return
             End If
             'La tabla de Impresoras no se pasa
             If nomtabla = "Impresoras" Then
+                conexion.Close()
                 Return
             End If
 
@@ -372,6 +382,7 @@ Public Class frmPrincipal
                     cantidad = cantidad + 1
                 Next
             End If
+            dataR.Close()
             System.Windows.Forms.Application.DoEvents()
             Try
                 If tipo_programa = "TPV" Then
@@ -411,12 +422,12 @@ Public Class frmPrincipal
                 ' The target table was already emptied above, so a table whose statement is left
                 ' empty ends up with no rows in the new database.
                 If sql.Length > 0 Then
-                    bd_anterior.GrabacionBD(sql)
+                    If bd_anterior.GrabacionBD(sql) = -1 Then copiaFallida = True
                 End If
                 System.Windows.Forms.Application.DoEvents()
             Catch ex As Exception
                 ' For PANADERIA, a productos copy that fails on unidadmedida sets empty
-                ' unidadmedida values in the new productos table to "Unidades". It then calls
+                ' unidadmedida values in the old productos table to "Unidades". It then calls
                 ' pasarTabla again, which opens a fresh old connection and empties and copies the
                 ' table once more.
                 If tipo_programa = "PANADERIA" And LCase(nomtabla) = "productos" Then
@@ -426,7 +437,7 @@ Public Class frmPrincipal
                         'paso por aqui los registros que esten correctos
                         Dim cadena As String = "unidadmedida=Unidades|"
                         Dim condicion As String = "unidadmedida like ''"
-                        bd.Update_BD_Local("productos", cadena, "", False, condicion)
+                        bd_anterior.Update_BD_Local("productos", cadena, "", False, condicion)
                         'Cierro la conexion abierta con el programa antiguo
                         conexion.Close()
                         'Vuelvo a llamar de nuevo a la función de copia
@@ -435,12 +446,14 @@ Public Class frmPrincipal
                 Else
                     ' Any other failure closes the old connection and leaves this table empty in
                     ' the new database. The loop in MigrarBD still goes on to the next table and
-                    ' still adds it to the grid.
+                    ' still adds it to the grid, but the migration is not marked as done.
                     conexion.Close()
+                    copiaFallida = True
 
 
                 End If
             End Try
+            conexion.Close()
         End If
 
     End Sub
@@ -487,6 +500,8 @@ Public Class frmPrincipal
 
                 End If
             End While
+            dataR.Close()
+            conexion.Close()
         End If
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
@@ -538,6 +553,8 @@ Public Class frmPrincipal
         ObtenerDisco_Procesador(disco_num, procesador)
 
         bd = AuxConexionBD.AbrirConexion()
+        ' No database to open (the question cancelled, or the file missing): the program ends.
+        If bd Is Nothing Then Environment.Exit(0)
         con = bd._conexion
         tipo_programa = obtenerNombreBD()
         'Primera vez que entra
@@ -637,8 +654,10 @@ Public Class frmPrincipal
         dataR = bd.ConsultaBD("Select * from relaciones_fijas where indice = 'Migracion.Net'")
         ' Any row with this indice counts as migrated, whatever datoa holds.
         If dataR.Read = True Then
+            dataR.Close()
             Return True
         Else
+            dataR.Close()
             Return False
         End If
     End Function

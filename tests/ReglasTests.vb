@@ -93,4 +93,25 @@ Public Class ReglasTests
         Assert.False(frm.Visible)
     End Sub
 
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Sub SiNoSePuedeCopiarSeAvisaYLaMigracionQuedaPendiente(sinBaseAnterior As Boolean)
+        Dim con = Muestras.Preparar("MODAS")
+        Dim frm = Muestras.Principal(con)
+        frm.Show()
+        If sinBaseAnterior Then
+            File.Delete(Path.Combine(Application.StartupPath, "MODAS.mdb"))
+        Else
+            Dim bd As New AuxConexionBD(con)
+            bd.GrabacionBD("drop table clientes")
+            bd.GrabacionBD("create table clientes (codigo INT, nombre TEXT, alta TEXT)")
+        End If
+        Assert.Equal(1, Muestras.Mensajes(AddressOf frm.cmdAceptar.PerformClick))
+
+        Assert.Equal(0L, Muestras.Valor(con, "select count(*) from relaciones_fijas where indice = 'Migracion.Net'"))
+        Assert.Equal(0L, Muestras.Valor(con, "select count(*) from FormaPago where codigo > 4"))
+        frm.Close()
+    End Sub
+
 End Class
