@@ -29,7 +29,6 @@ Public Class AuxConexionBD
                                 " ", "Conexion Manual", "", -1, -1)
 
         Dim cadena_connection As String = ""
-        Dim Version_ConexionManual As Long = -1
 
         Select Case Trim(cadena_db)
 
@@ -53,8 +52,6 @@ Public Class AuxConexionBD
                 cadena_db = "TPVZAPATERIA"
             Case "9"
                 cadena_db = "TPVJOYERIA"
-            Case Else
-                cadena_db = cadena_db
         End Select
 
 
@@ -249,7 +246,6 @@ Public Class AuxConexionBD
 
     Private Function ConstructorCadenaValores(ByVal Tabla As String, ByVal campos As String(), ByVal valores As String()) As String
         Dim i As Integer
-        Dim Resultado As String = ""
         Dim CadenaValores As String = ""
         Dim ds As New DataSet
 
@@ -263,19 +259,19 @@ Public Class AuxConexionBD
                 Select Case ds.Tables("tabla").Columns(campos(i)).DataType.ToString
                     Case "System.Int32", "System.Int16", "System.Int64", "System.Integer"
                         If IsNothing(valores(i)) Then
-                            CadenaValores = CadenaValores & CType(0, String) & ", "
+                            CadenaValores = CadenaValores & "0, "
                         Else
                             CadenaValores = CadenaValores & IIf(valores(i).Length = 0, 0, valores(i)) & ", "
                         End If
                     Case "System.Double"
                         If IsNothing(valores(i)) Then
-                            CadenaValores = CadenaValores & CType(0, String) & ", "
+                            CadenaValores = CadenaValores & "0, "
                         Else
                             CadenaValores = CadenaValores & IIf(valores(i).Length = 0, 0, Replace(valores(i), ",", ".")) & ", "
                         End If
                     Case "System.Boolean"
                         If IsNothing(valores(i)) Then
-                            CadenaValores = CadenaValores & CType(0, String) & ", "
+                            CadenaValores = CadenaValores & "0, "
                         Else
                             CadenaValores = CadenaValores & IIf(valores(i).Length = 0, 0, valores(i)) & ", "
                         End If
@@ -296,16 +292,11 @@ Public Class AuxConexionBD
         Next
 
         CadenaValores = Mid(CadenaValores, 1, Len(CadenaValores) - 2)
-        CadenaValores = "(" & CadenaValores & ")"
-
-        Resultado = CadenaValores
-
-        Return Resultado
+        Return "(" & CadenaValores & ")"
     End Function
 
     Private Function ConstructorCadenaValoresUpdate(ByVal Tabla As String, ByVal campos As String(), ByVal valores As String()) As String
         Dim i As Integer
-        Dim Resultado As String = ""
         Dim CadenaValores As String = ""
         Dim ds As New DataSet
 
@@ -334,11 +325,7 @@ Public Class AuxConexionBD
             End If
         Next
 
-        CadenaValores = Mid(CadenaValores, 1, Len(CadenaValores) - 2)
-
-        Resultado = CadenaValores
-
-        Return Resultado
+        Return Mid(CadenaValores, 1, Len(CadenaValores) - 2)
     End Function
 
     Private Shared Function LiteralSql(ByVal valor As String) As String
@@ -541,8 +528,6 @@ Public Class AuxConexionBD
 
         Dim JangoFolder As String = AppPath(False)
 
-        JangoFolder = JangoFolder
-        Dim fic As Integer = FreeFile()
         Dim migracion_tienda As String
         If tienda = "Servidor" Then
             migracion_tienda = Dir(JangoFolder & "\s_servidor*.sql", vbNormal)
