@@ -207,8 +207,6 @@ Public Class frmPrincipal
                         ' tipo_programa is always upper case, see obtenerNombreBD.
                         If (tipo_programa.Contains("TPV") Or tipo_programa = "PERFUMERIA" Or tipo_programa = "TALLACOLOR" Or tipo_programa = "ZAPATERIA" Or tipo_programa = "PANADERIA" Or tipo_programa = "SUPERMERCADO") And (LCase(nomtabla) = "caracteristicascabello" Or _
                                                                                                                                                                                LCase(nomtabla) = "ciclosenfermedades" Or _
-                                                                                                                                                                               LCase(nomtabla) = "ciclosenfermedades" Or _
-                                                                                                                                                                               LCase(nomtabla) = "ciclosenfermedades" Or _
                                                                                                                                                                                LCase(nomtabla) = "detalle_familia" Or _
                                                                                                                                                                                LCase(nomtabla) = "detalle_ventas_pack_servicios" Or _
                                                                                                                                                                                LCase(nomtabla) = "detsegfotografico" Or _
@@ -236,12 +234,12 @@ Public Class frmPrincipal
                                     ' The field only moves on at i += 1, after this wait.
                                     Dim espera As New frmEspera(nomtabla, posicion, tamaño, col, tam, idioma)
                                     espera.Show()
-                                    Dim hilo1 = New Thread(AddressOf pasarTabla)
-                                    hilo1.Start()
+                                    Dim hilo = New Thread(AddressOf pasarTabla)
+                                    hilo.Start()
                                     Me.Refresh()
                                     Dim todovivo As Boolean = True
                                     While todovivo = True
-                                        todovivo = hilo1.IsAlive
+                                        todovivo = hilo.IsAlive
                                         ' DoEvents keeps the form painting and the progress timer
                                         ' ticking while the copy thread runs. cmdAceptar_Click hid
                                         ' fr_botones before MigrarBD, so Aceptar cannot be clicked
@@ -391,10 +389,6 @@ Public Class frmPrincipal
                     If LCase(nomtabla) = "cabecera_factura" Or LCase(nomtabla) = "cabecera_factura_1" Then
                         sql = ""
                     ElseIf LCase(nomtabla) = "detalle_factura" Or LCase(nomtabla) = "detalle_factura_1" Then
-                        Dim cabe_factura As String = "cabecera_factura"
-                        If LCase(nomtabla) = "detalle_factura_1" Then
-                            cabe_factura = "cabecera_factura_1"
-                        End If
                         sql = ""
                     ElseIf LCase(nomtabla) = "historicostock" Then
                         sql = ""
@@ -478,13 +472,12 @@ Public Class frmPrincipal
             Dim sql As String = "select * from FormaPago"
             Dim dataR As OleDbDataReader
             'Necesito ver que llevo pasados de registros
-            dataR = bdAnt.ConsultaBD("select * from FormaPago")
+            dataR = bdAnt.ConsultaBD(sql)
             While dataR.Read = True
                 nomtabla = "FormaPago"
                 ' Codes 1 to 4 are never copied; those rows stay as they are in the new database.
                 Dim codigo As Integer = dataR.Item("codigo")
                 If codigo > 4 Then 'Si anteriormente, hubo pasta de formas de pago
-                    cadena = ""
                     cadena = "codigo=" & dataR.Item("codigo") & "|"
                     cadena = cadena & "nombre=" & dataR.Item("nombre") & "|"
                     cadena = cadena & "codigocliente=" & dataR.Item("codigocliente") & "|"
@@ -536,7 +529,6 @@ Public Class frmPrincipal
     ''' </summary>
     Public Sub New(conexion As OleDb.OleDbConnection, disco As String, proc As String, tamaño As Utilidades.Redimensionar, idiomaTrad As String)
         con = conexion
-        Dim cadena As String = con.ConnectionString
         bd = New AuxConexionBD(con)
         disco_num = disco
         procesador = proc
@@ -737,8 +729,8 @@ Public Class frmPrincipal
         cadena = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Application.StartupPath & "\Informes.accdb"
         Dim conexion As New OleDb.OleDbConnection(cadena)
         conexion.Open()
-        Dim bd_2 As New AuxConexionBD(conexion)
-        Dim dataR As OleDb.OleDbDataReader = bd_2.ConsultaBD("select * from listadostemporal")
+        Dim bdInformes As New AuxConexionBD(conexion)
+        Dim dataR As OleDb.OleDbDataReader = bdInformes.ConsultaBD("select * from listadostemporal")
         If dataR.Read = True Then
             disco = dataR.Item("list2")
             procesador = dataR.Item("list1")
